@@ -42,7 +42,7 @@ Module Module1
         ' which is opaque red.
         sett.Forecolor = Color.FromArgb(Val("&HFF" & objIniFile.IniGet("." & "\Settings.ini", "Settings", "ForeColor", "000000")))
         sett.LastSatColor = Color.FromArgb(Val("&HFF" & objIniFile.IniGet("." & "\Settings.ini", "Settings", "lastsatcolor", "FFFFFF")))
-        sett.LastSatColorFont = Color.FromArgb(Val("&HFF" & objIniFile.IniGet("." & "\Settings.ini", "Settings", "lastsatcolorfont ", "FF0000")))
+        sett.LastSatColorFont = Color.FromArgb(Val("&HFF" & objIniFile.IniGet("." & "\Settings.ini", "Settings", "lastsatcolorfont", "FF0000")))
         sett.Est = objIniFile.IniGetSection("." & "\Settings.ini", "Est")
         sett.West = objIniFile.IniGetSection("." & "\Settings.ini", "Ovest")
         sett.showlogo = CBool(objIniFile.IniGet("." & "\Settings.ini", "Settings", "qwe", 0))
