@@ -93,7 +93,8 @@ Public Class Form1
     Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             curx = e.X
-            cury = e.Y
+            ' The label lies lower in the form, so its Top is added for Label1_MouseMove.
+            cury = e.Y + PictureBox1.Top
         End If
     End Sub
 
@@ -148,8 +149,9 @@ Public Class Form1
         Dim myleft As Integer = 3
         Dim mytop As Integer = 10
         ' Sorting the positions with the colours as items keeps each colour with its position; the
-        ' positions compare as strings, and the reverse makes that order descending.
-        Array.Sort(str, scol)
+        ' positions compare as numbers, and the reverse makes that order descending.
+        Dim bynumber = Comparer(Of String).Create(Function(a, b) Val(a).CompareTo(Val(b)))
+        Array.Sort(str, scol, bynumber)
         Array.Reverse(str)
         Array.Reverse(scol)
         For x = 0 To str.Length - 1
@@ -202,7 +204,7 @@ Public Class Form1
             str2((x / 2)) = sett.West(x)
             scol2((x / 2)) = sett.West(x + 1)
         Next
-        Array.Sort(str2, scol2)
+        Array.Sort(str2, scol2, bynumber)
         Array.Reverse(str2)
         Array.Reverse(scol2)
         For x = 0 To str2.Length - 1
@@ -236,10 +238,8 @@ Public Class Form1
             AddHandler MyText.Click, AddressOf ButClick
             gb2.Controls.Add(MyText)
             myleft = myleft + 35
-            ' This is set inside the loop, so an empty West list leaves gb2 at its designer
-            ' height.
-            gb2.Height = mytop + 25
         Next
+        gb2.Height = mytop + 25
         ' Each button is 35 wide, plus the 3 px left margin and the border, e.g. MaxButton 5 gives
         ' 182.
         gb.Width = sett.MaxButton * 35 + 7
@@ -348,7 +348,6 @@ Public Class Form1
         ' A WM_USER + 1 (&H401) message shows the window; every other message goes to the base
         ' handler.
         If m.Msg = WM_USER + 1 Then
-            MsgBox("O")
             Me.Show()
         Else
             MyBase.WndProc(m)
