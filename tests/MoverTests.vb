@@ -11,6 +11,7 @@ Public Class MoverTests
     Private ReadOnly exeDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
     Private ReadOnly left As New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
     Private form As Form1
+    Private Const Ovest As String = "3450=FFC080" & vbLf & "3550=C0C0FF"
 
     Public Sub New()
         IO.Directory.CreateDirectory(folder)
@@ -23,13 +24,13 @@ Public Class MoverTests
         If form IsNot Nothing Then form.Dispose()
     End Sub
 
-    Private Sub WriteIni(Optional ByVal dir As String = Nothing, Optional ByVal west As String = "3450=FFC080" & vbLf & "3550=C0C0FF")
+    Private Sub WriteIni(Optional ByVal dir As String = Nothing, Optional ByVal west As String = Ovest)
         IO.File.WriteAllText("Settings.ini", "[Settings]" & vbLf & "DefaultDir=" & If(dir, exeDir) & vbLf & "maxb=3" & vbLf & _
             "ForeColor=000000" & vbLf & "lastsatcolor=FFFFFF" & vbLf & "lastsatcolorfont=00FFFF" & vbLf & "Pos=0,0" & vbLf & _
             "[Est]" & vbLf & "48=FF0000" & vbLf & "90=00FF00" & vbLf & "130=0000FF" & vbLf & "282=FFFF00" & vbLf & "[Ovest]" & vbLf & west)
     End Sub
 
-    Private Function OpenPanel(Optional ByVal dir As String = Nothing, Optional ByVal west As String = "3450=FFC080" & vbLf & "3550=C0C0FF") As Form1
+    Private Function OpenPanel(Optional ByVal dir As String = Nothing, Optional ByVal west As String = Ovest) As Form1
         WriteIni(dir, west)
         If form IsNot Nothing Then form.Dispose()
         form = New Form1
