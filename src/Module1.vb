@@ -59,7 +59,9 @@ Module Module1
         Try
             ' A missing key makes OpenSubKey return Nothing. The resulting exception is swallowed
             ' and ii stays 0.
-            ii = CInt(Registry.CurrentUser.OpenSubKey("Software\Telradex\SS2DiSEqC").GetValue("SATLast"))
+            Using key = Registry.CurrentUser.OpenSubKey("Software\Telradex\SS2DiSEqC")
+                ii = CInt(key.GetValue("SATLast"))
+            End Using
         Catch ex As Exception
         End Try
         ' Only a positive stored number counts as a last satellite; otherwise LastSat keeps its
@@ -130,7 +132,7 @@ Module Module1
         Else
             mainfrm1 = New Form1
             mainfrm1.Top = 0
-            mainfrm1.Top = 0
+            mainfrm1.Left = 0
             Application.Run(mainfrm1)
         End If
 
