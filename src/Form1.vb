@@ -30,32 +30,31 @@ Public Class Form1
     Sub ButClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim grp As Control
         Dim ct As Control
-        Dim CtrlType As Button = CType(sender, Button)
+        Dim clickedButton As Button = CType(sender, Button)
         For Each grp In Controls
             If TypeOf grp Is GroupBox Then
                 For Each ct In grp.Controls
                     If TypeOf ct Is Button Then
-                        If ct.GetType() IsNot CtrlType Then
+                        If ct.GetType() IsNot clickedButton Then
                             CType(ct, Button).FlatStyle = FlatStyle.Standard
                             If CType(ct, Button) Is oldbt Then
                                 CType(ct, Button).BackColor = lastsatcolor
                                 CType(ct, Button).ForeColor = lastsatcolorfont
                             End If
                         Else
-                            CType(sender, Button).FlatStyle = FlatStyle.Flat
+                            clickedButton.FlatStyle = FlatStyle.Flat
                         End If
                     End If
                 Next
             End If
         Next
         ' Keep the clicked button's own colours so the next click can restore them through oldbt.
-        lastsatcolor = CType(sender, Button).BackColor
-        lastsatcolorfont = CType(sender, Button).ForeColor
-        CType(sender, Button).FlatStyle = FlatStyle.Flat
-        CType(sender, Button).BackColor = sett.LastSatColor
-        CType(sender, Button).ForeColor = sett.LastSatColorFont
+        lastsatcolor = clickedButton.BackColor
+        lastsatcolorfont = clickedButton.ForeColor
+        clickedButton.FlatStyle = FlatStyle.Flat
+        clickedButton.BackColor = sett.LastSatColor
+        clickedButton.ForeColor = sett.LastSatColorFont
         Try
-            Dim smth As New Process
             If File.Exists(sett.DefaultDir & "SS2DiSEqC.exe") Then
                 ' Tag holds the raw position plus a trailing "E" or "W"; Left drops that letter,
                 ' so Tag "130E" runs SS2DiSEqC.exe with "sat 130".
@@ -68,7 +67,7 @@ Public Class Form1
             MsgBox(ex.ToString)
         End Try
         ' oldbt is set last; the tray tooltip reads its Tag.
-        oldbt = CType(sender, Button)
+        oldbt = clickedButton
     End Sub
 
     Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
