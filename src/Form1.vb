@@ -81,8 +81,8 @@ Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim PosX As Integer
             Dim PosY As Integer
-            PosX = Cursor.Position.X.ToString
-            PosY = Cursor.Position.Y.ToString
+            PosX = Cursor.Position.X
+            PosY = Cursor.Position.Y
             ' Subtracting the grab offset from mouse down keeps the window from jumping under the
             ' cursor.
             SetDesktopLocation(PosX - curx, PosY - cury)
@@ -113,8 +113,8 @@ Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim PosX As Integer
             Dim PosY As Integer
-            PosX = Cursor.Position.X.ToString
-            PosY = Cursor.Position.Y.ToString
+            PosX = Cursor.Position.X
+            PosY = Cursor.Position.Y
             ' The label's mouse coordinates start at its own top, which lies lower in the form, so
             ' its Top is also subtracted.
             SetDesktopLocation(PosX - curx, PosY - cury - PictureBox2.Top)
@@ -135,7 +135,6 @@ Public Class Form1
         PictureBox2.ForeColor = Color.FromArgb(0, 0, 0)
 
         Dim x As Integer
-        Dim y As Integer
         Dim str As String()
         Dim scol As String()
         ' Est is a flat list of pairs, position then hex colour, so it yields Length / 2 buttons.
@@ -154,8 +153,7 @@ Public Class Form1
         Array.Reverse(str)
         Array.Reverse(scol)
         For x = 0 To str.Length - 1
-            i = x
-            If (Array.IndexOf(arr, i) > -1) Then
+            If (Array.IndexOf(arr, x) > -1) Then
                 mytop = mytop + 20
                 myleft = 3
             End If
@@ -207,8 +205,7 @@ Public Class Form1
         Array.Reverse(str2)
         Array.Reverse(scol2)
         For x = 0 To str2.Length - 1
-            y = x
-            If (Array.IndexOf(arr, y) > -1) Then
+            If (Array.IndexOf(arr, x) > -1) Then
                 mytop = mytop + 20
                 myleft = 3
             End If
@@ -310,8 +307,8 @@ Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim PosX As Integer
             Dim PosY As Integer
-            PosX = Cursor.Position.X.ToString
-            PosY = Cursor.Position.Y.ToString
+            PosX = Cursor.Position.X
+            PosY = Cursor.Position.Y
             SetDesktopLocation(PosX - curx, PosY - cury)
         End If
     End Sub
