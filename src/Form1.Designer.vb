@@ -17,8 +17,8 @@ Partial Class Form1
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents PictureBox1 As System.Windows.Forms.Label
-    Friend WithEvents PictureBox2 As System.Windows.Forms.Label
+    Friend WithEvents lblEst As System.Windows.Forms.Label
+    Friend WithEvents lblWest As System.Windows.Forms.Label
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
     Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
     Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
@@ -35,8 +35,8 @@ Partial Class Form1
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Form1))
         Me.Label4 = New System.Windows.Forms.Label
-        Me.PictureBox1 = New System.Windows.Forms.Label
-        Me.PictureBox2 = New System.Windows.Forms.Label
+        Me.lblEst = New System.Windows.Forms.Label
+        Me.lblWest = New System.Windows.Forms.Label
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
@@ -57,25 +57,25 @@ Partial Class Form1
         Me.Label4.TabIndex = 33
         Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'PictureBox1
+        'lblEst
         '
-        Me.PictureBox1.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.PictureBox1.Location = New System.Drawing.Point(0, 16)
-        Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(16, 88)
-        Me.PictureBox1.TabIndex = 37
-        Me.PictureBox1.Text = "EST"
-        Me.PictureBox1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblEst.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblEst.Location = New System.Drawing.Point(0, 16)
+        Me.lblEst.Name = "lblEst"
+        Me.lblEst.Size = New System.Drawing.Size(16, 88)
+        Me.lblEst.TabIndex = 37
+        Me.lblEst.Text = "EST"
+        Me.lblEst.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
-        'PictureBox2
+        'lblWest
         '
-        Me.PictureBox2.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.PictureBox2.Location = New System.Drawing.Point(0, 104)
-        Me.PictureBox2.Name = "PictureBox2"
-        Me.PictureBox2.Size = New System.Drawing.Size(16, 88)
-        Me.PictureBox2.TabIndex = 37
-        Me.PictureBox2.Text = "WEST"
-        Me.PictureBox2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.lblWest.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblWest.Location = New System.Drawing.Point(0, 104)
+        Me.lblWest.Name = "lblWest"
+        Me.lblWest.Size = New System.Drawing.Size(16, 88)
+        Me.lblWest.TabIndex = 37
+        Me.lblWest.Text = "WEST"
+        Me.lblWest.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'NotifyIcon1
         '
@@ -150,8 +150,8 @@ Partial Class Form1
         Me.ClientSize = New System.Drawing.Size(224, 200)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.PictureBox2)
-        Me.Controls.Add(Me.PictureBox1)
+        Me.Controls.Add(Me.lblWest)
+        Me.Controls.Add(Me.lblEst)
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.gb)
         Me.Controls.Add(Me.gb2)

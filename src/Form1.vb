@@ -89,27 +89,27 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
+    Private Sub lblEst_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblEst.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             curx = e.X
             ' The label lies lower in the form, so its Top is added for Label1_MouseMove.
-            cury = e.Y + PictureBox1.Top
+            cury = e.Y + lblEst.Top
         End If
     End Sub
 
-    Private Sub PictureBox2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseDown
+    Private Sub lblWest_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblWest.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             curx = e.X
             cury = e.Y
         End If
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
+    Private Sub lblEst_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblEst.MouseMove
         Label1_MouseMove(sender, e)
     End Sub
 
 
-    Private Sub PictureBox2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseMove
+    Private Sub lblWest_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblWest.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Dim PosX As Integer
             Dim PosY As Integer
@@ -117,7 +117,7 @@ Public Class Form1
             PosY = Cursor.Position.Y
             ' The label's mouse coordinates start at its own top, which lies lower in the form, so
             ' its Top is also subtracted.
-            SetDesktopLocation(PosX - curx, PosY - cury - PictureBox2.Top)
+            SetDesktopLocation(PosX - curx, PosY - cury - lblWest.Top)
         End If
     End Sub
 
@@ -131,8 +131,8 @@ Public Class Form1
             arr(i - 1) = i * sett.MaxButton
         Next
         Me.ForeColor = sett.Forecolor
-        PictureBox1.ForeColor = Color.FromArgb(0, 0, 0)
-        PictureBox2.ForeColor = Color.FromArgb(0, 0, 0)
+        lblEst.ForeColor = Color.FromArgb(0, 0, 0)
+        lblWest.ForeColor = Color.FromArgb(0, 0, 0)
 
         Dim x As Integer
         Dim str As String()
@@ -185,14 +185,14 @@ Public Class Form1
         ' Each extra row adds 20 to mytop, and 25 covers the last row and the border, e.g. two
         ' rows give 30 + 25 = 55.
         gb.Height = mytop + 25
-        PictureBox1.Top = gb.Top
-        PictureBox1.Height = gb.Height
+        lblEst.Top = gb.Top
+        lblEst.Height = gb.Height
         myleft = 3
         mytop = 10
         ' The west group sits directly under the east group, so it must be placed after gb.Height
         ' is final.
         gb2.Top = gb.Top + gb.Height
-        PictureBox2.Top = gb2.Top
+        lblWest.Top = gb2.Top
         Dim str2 As String()
         Dim scol2 As String()
         ReDim str2(((sett.West.Length / 2)) - 1)
@@ -240,7 +240,7 @@ Public Class Form1
         ' 182.
         gb.Width = sett.MaxButton * 35 + 7
         gb2.Width = sett.MaxButton * 35 + 7
-        PictureBox2.Height = gb2.Height
+        lblWest.Height = gb2.Height
         Me.Width = gb2.Left + gb2.Width + 3
         Me.Height = gb2.Top + gb2.Height + 3
         MemoryManagement.FlushMemory()
@@ -350,7 +350,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub lblEst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblEst.Click
 
 
     End Sub

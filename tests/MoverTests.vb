@@ -150,7 +150,7 @@ Public Class MoverTests
     <Fact>
     Public Sub DraggingTheTitleTheLabelsOrThePanelMovesItWithoutAJump()
         Dim f As Form1 = OpenPanel()
-        For Each handle As Control In {f.Label1, f.PictureBox1, f.PictureBox2, f}
+        For Each handle As Control In {f.Label1, f.lblEst, f.lblWest, f}
             Dim top As Integer = If(handle Is f, 0, handle.Top)
             Dim name As String = If(handle Is f, "Form1", handle.Name)
             f.SetDesktopLocation(100, 100)
