@@ -324,15 +324,14 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim ini2 As New cIniArray
-        ' This saves "Top,Left" to Settings.ini in the current directory; Form1_Load puts posX
-        ' into Top, so posX must hold the Top value.
-        ini2.IniWrite(".\Settings.ini", "Settings", "pos", Me.Top & "," & Me.Left)
+        Dim objIniFile As New cIniArray
+        ' This saves "Top,Left" to Settings.ini in the current directory, as Form1_Load reads it.
+        objIniFile.IniWrite(".\Settings.ini", "Settings", "pos", Me.Top & "," & Me.Left)
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Top = sett.posX
-        Me.Left = sett.posY
+        Me.Top = sett.posTop
+        Me.Left = sett.posLeft
 
     End Sub
 

@@ -14,7 +14,7 @@ Module Module1
         Public LastSatColor As Color, LastSatColorFont As Color
         Public LastSat As String
         Public showlogo As Boolean
-        Public posX, posY As Integer
+        Public posTop, posLeft As Integer
     End Structure
 
     Public mainfrm1 As Form1
@@ -29,7 +29,7 @@ Module Module1
     ''' </summary>
     Public Sub ReadSettings()
         Dim objIniFile As New cIniArray
-        Dim ii As Integer
+        Dim satLast As Integer
 
         sett.DefaultDir = objIniFile.IniGet("." & "\Settings.ini", "Settings", "DefaultDir", "none")
         ' Without a DefaultDir entry nothing else is read, so the button count, colours, lists and
@@ -46,28 +46,28 @@ Module Module1
         sett.Est = objIniFile.IniGetSection("." & "\Settings.ini", "Est")
         sett.West = objIniFile.IniGetSection("." & "\Settings.ini", "Ovest")
         sett.showlogo = CBool(objIniFile.IniGet("." & "\Settings.ini", "Settings", "qwe", 0))
-        Dim qwe As String = objIniFile.IniGet("." & "\Settings.ini", "Settings", "Pos", "0,0")
+        Dim pos As String = objIniFile.IniGet("." & "\Settings.ini", "Settings", "Pos", "0,0")
 
 
-        ' Pos is stored as "x,y". For example, "120,40" gives posX 120 and posY 40.
-        Dim squerflength() = Split(qwe, ",")
-        sett.posX = squerflength(0)
-        sett.posY = squerflength(1)
+        ' Pos is stored as "top,left". For example, "120,40" gives posTop 120 and posLeft 40.
+        Dim posParts() = Split(pos, ",")
+        sett.posTop = posParts(0)
+        sett.posLeft = posParts(1)
 
         'Lettura registro per attribuire posizione all ultimo satellite
-        ii = 0
+        satLast = 0
         Try
             ' A missing key makes OpenSubKey return Nothing. The resulting exception is swallowed
-            ' and ii stays 0.
+            ' and satLast stays 0.
             Using key = Registry.CurrentUser.OpenSubKey("Software\Telradex\SS2DiSEqC")
-                ii = CInt(key.GetValue("SATLast"))
+                satLast = CInt(key.GetValue("SATLast"))
             End Using
         Catch ex As Exception
         End Try
         ' Only a positive stored number counts as a last satellite; otherwise LastSat keeps its
         ' previous value.
-        If ii > 0 Then
-            sett.LastSat = CStr(ii)
+        If satLast > 0 Then
+            sett.LastSat = CStr(satLast)
         End If
 
     End Sub

@@ -221,8 +221,8 @@ Public Class MoverTests
         RunThenExit(Sub() mainfrm1.SetDesktopLocation(120, 40))
         Assert.Equal("40,120", New cIniArray().IniGet("Settings.ini", "Settings", "Pos", ""))
         ReadSettings()
-        Assert.Equal(40, sett.posX)
-        Assert.Equal(120, sett.posY)
+        Assert.Equal(40, sett.posTop)
+        Assert.Equal(120, sett.posLeft)
     End Sub
 
 End Class
