@@ -85,35 +85,35 @@ Module Module1
         ' Each channel is written as two zero-padded hex digits, the format ReadSettings parses
         ' back. For example, R=10, G=255, B=0 gives "0AFF00".
         isstring = Hex(sett.Forecolor.R)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         isstring = Hex(sett.Forecolor.G)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         isstring = Hex(sett.Forecolor.B)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         objIniFile.IniWrite("." & "\Settings.ini", "Settings", "ForeColor", colorstring)
         colorstring = ""
         isstring = Hex(sett.LastSatColor.R)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         isstring = Hex(sett.LastSatColor.G)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         isstring = Hex(sett.LastSatColor.B)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         objIniFile.IniWrite("." & "\Settings.ini", "Settings", "LastSatColor", colorstring)
         colorstring = ""
         isstring = Hex(sett.LastSatColorFont.R)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         isstring = Hex(sett.LastSatColorFont.G)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         isstring = Hex(sett.LastSatColorFont.B)
-        If Len(isstring) = 1 Then isstring = CStr(0) & isstring
+        If Len(isstring) = 1 Then isstring = "0" & isstring
         colorstring = colorstring + isstring
         objIniFile.IniWrite("." & "\Settings.ini", "Settings", "LastSatColorFont", colorstring)
     End Sub
@@ -144,9 +144,8 @@ Module Module1
     ''' </summary>
     Public Function checkProcess() As Boolean
 
-        Dim curProcess As Object, processes() As Process
-        curProcess = Process.GetCurrentProcess
-        processes = CType(Process.GetProcessesByName(curProcess.ProcessName), Process())
+        Dim processes() As Process
+        processes = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
 
         If processes.Length > 1 Then
             Return True
