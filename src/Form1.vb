@@ -123,12 +123,12 @@ Public Class Form1
 
     Public Sub CreaControl()
 
-        Dim arr(19)
+        Dim rowStarts(19)
         Dim i As Integer
         For i = 1 To 20
-            ' arr holds the multiples of MaxButton (with MaxButton 5: 5, 10, … 100); a button
+            ' rowStarts holds the multiples of MaxButton (with MaxButton 5: 5, 10, … 100); a button
             ' index found there starts a new row, so only the first 20 rows wrap.
-            arr(i - 1) = i * sett.MaxButton
+            rowStarts(i - 1) = i * sett.MaxButton
         Next
         Me.ForeColor = sett.Forecolor
         lblEst.ForeColor = Color.FromArgb(0, 0, 0)
@@ -153,7 +153,7 @@ Public Class Form1
         Array.Reverse(str)
         Array.Reverse(scol)
         For x = 0 To str.Length - 1
-            If (Array.IndexOf(arr, x) > -1) Then
+            If (Array.IndexOf(rowStarts, x) > -1) Then
                 mytop = mytop + 20
                 myleft = 3
             End If
@@ -205,7 +205,7 @@ Public Class Form1
         Array.Reverse(str2)
         Array.Reverse(scol2)
         For x = 0 To str2.Length - 1
-            If (Array.IndexOf(arr, x) > -1) Then
+            If (Array.IndexOf(rowStarts, x) > -1) Then
                 mytop = mytop + 20
                 myleft = 3
             End If
