@@ -138,11 +138,11 @@ Public Class Form1
         Dim str As String()
         Dim scol As String()
         ' Est is a flat list of pairs, position then hex colour, so it yields Length / 2 buttons.
-        ReDim str(((sett.Est.Length / 2)) - 1)
-        ReDim scol(((sett.Est.Length / 2)) - 1)
+        ReDim str(sett.Est.Length / 2 - 1)
+        ReDim scol(sett.Est.Length / 2 - 1)
         For x = 0 To sett.Est.Length - 1 Step 2
-            str((x / 2)) = sett.Est(x)
-            scol((x / 2)) = sett.Est(x + 1)
+            str(x / 2) = sett.Est(x)
+            scol(x / 2) = sett.Est(x + 1)
         Next
         Dim myleft As Integer = 3
         Dim mytop As Integer = 10
@@ -195,11 +195,11 @@ Public Class Form1
         lblWest.Top = gb2.Top
         Dim str2 As String()
         Dim scol2 As String()
-        ReDim str2(((sett.West.Length / 2)) - 1)
-        ReDim scol2(((sett.West.Length / 2)) - 1)
+        ReDim str2(sett.West.Length / 2 - 1)
+        ReDim scol2(sett.West.Length / 2 - 1)
         For x = 0 To sett.West.Length - 1 Step 2
-            str2((x / 2)) = sett.West(x)
-            scol2((x / 2)) = sett.West(x + 1)
+            str2(x / 2) = sett.West(x)
+            scol2(x / 2) = sett.West(x + 1)
         Next
         Array.Sort(str2, scol2, bynumber)
         Array.Reverse(str2)
