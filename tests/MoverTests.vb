@@ -103,6 +103,7 @@ Public Class MoverTests
             Assert.Null(mainfrm1)
         Finally
             running.Kill()
+            running.WaitForExit()
         End Try
     End Sub
 
